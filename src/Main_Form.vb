@@ -341,10 +341,90 @@ next_comp:
 
   End Sub
 
+  ''' <summary>
+  ''' Sets side and both_sides from the "Test Point Side" radio buttons: 1 is the top side, 2 the
+  ''' bottom side, and Both draws side 1 and then side 2.
+  ''' </summary>
+  Sub evaluate_side_to_test_radio_buttons()
+    both_sides = Me.rb_both.Checked
+    If Me.rb_bottom.Checked Then
+      side = 2
+    Else
+      side = 1
+    End If
+  End Sub
+  ''' <summary>
+  ''' Sets each net's required number of test points: none where the net has at least the minimum
+  ''' number of vias or a pin on a checked part, else one. Then draws the keepouts of the chosen side.
+  ''' </summary>
+  Sub go()
+    ''###################################################
+    ''### assign the test points needed on each net   ###
+    ''###################################################
+    Dim min_vias As Int32
+    Dim net As MGCPCB.Net
+    Dim nets As MGCPCB.Nets
+    Dim pin As MGCPCB.Pin
+    Dim needs_tp As Boolean
+    '
+    If Not Int32.TryParse(Me.txt_min_vias.Text, min_vias) Then
+      MsgBox("Please enter the minimum number of vias on a net so that it doesn't need a Test Point.")
+      Exit Sub
+    End If
+    ' The lists' SelectedIndexChanged fires before the check changes, so take the form as it is now.
+    evaluate_side_to_test_radio_buttons()
+    modify_reflist_to_show()
+    modify_jtag_comps()
+    close_window("Test Point Assignment")
+    '
+    nets = doc.Nets(MGCPCB.EPcbSelectionType.epcbSelectAll, False, "*")
+    pb_status.Minimum = 0
+    pb_status.Maximum = nets.Count
+    pb_status.Step = 1
+    For Each net In nets
+      ' Enough vias to probe, or a pin on a checked through-hole or JTAG chain part: no test point.
+      needs_tp = net.Vias(MGCPCB.EPcbSelectionType.epcbSelectAll).Count < min_vias
+      For Each pin In net.Pins(MGCPCB.EPcbSelectionType.epcbSelectAll)
+        If reflist_to_show.Contains(pin.Component.RefDes) Or jtag_comps.Contains(pin.Component.RefDes) Then needs_tp = False
+      Next pin
+      If needs_tp Then
+        net.RequiredNumberOfTestPoints = 1
+      Else
+        net.RequiredNumberOfTestPoints = 0
+      End If
+      pb_status.PerformStep()
+    Next net
+    pb_status.Value = 0
+    '
+    ' Both draws the top side first, then the bottom side.
+    If both_sides Then
+      side = 1
+      draw_testpoint_keepouts()
+      side = 2
+    End If
+    draw_testpoint_keepouts()
+  End Sub
+
   ''########################################################################################################
   ''########################################################################################################
   ''########################################################################################################
   ''################# BUTTON CLICK SUBROUTINES #############################################################
+  Sub Main_FormLoad(ByVal sender As System.Object, _
+                    ByVal e As System.EventArgs)
+    proceed = True
+    get_ver()
+    If proceed Then MGCPCB_Connect()
+    If doc Is Nothing Then
+      MsgBox("No licensed PCB document is open.  Open one in the PCB editor, then start over.")
+      Me.Close()
+      Exit Sub
+    End If
+    Me.lbl_show_only.Text = "Through-hole parts: their nets can be probed at the pins."
+    Me.lbl_jtag_chain.Text = "Parts on the JTAG chain: their nets are tested through it."
+    Me.rb_top.Checked = True
+    get_reflist_to_show(doc.Components(MGCPCB.EPcbSelectionType.epcbSelectAll, MGCPCB.EPcbComponentType.epcbCompGeneral, _
+  MGCPCB.EPcbCelltype.epcbCelltypePackage, "*"))
+  End Sub
   Sub Cmd_quitClick(ByVal sender As System.Object, _
                     ByVal e As System.EventArgs)
     Me.Close()
