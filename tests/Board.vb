@@ -24,9 +24,11 @@ Module Board
     Return net
   End Function
 
-  ' Adds an outline of the fabrication type to the part and gives back its points.
+  ' Adds an outline of the fabrication type to the part and gives back its points, which differ
+  ' from those of every other outline of the board.
   Function AddOutline(ByVal comp As Component, ByVal type As EPcbFabricationType, ByVal closed As Boolean) As Double(,)
-    Dim points As Double(,) = {{0, 100, 100, 0}, {0, 0, 50, 50}}
+    Dim x As Double = Automation_Module.doc.ComponentList.IndexOf(comp) * 1000 + comp.FabricationList.Count * 100
+    Dim points As Double(,) = {{x, x + 50, x + 50, x}, {0, 0, 50, 50}}
     comp.FabricationList.Add(New FabricationLayerGfx With {.Type = type, .Geometry = New Geometry With {.Points = points, .IsClosed = closed}})
     Return points
   End Function

@@ -2,11 +2,13 @@ Imports MGCPCB
 
 Public Class GoTests
   ' Nets: enough vias, a pin on a checked through-hole part, a pin on a checked JTAG chain part, none of these.
+  Private top_outline As Double(,)
+
   Private Function OpenBoard(ByVal form As Main_Form) As Net()
     Dim doc = Board.Open()
     Dim j1 = AddPart("J1"), j2 = AddPart("J2", side:=EPcbSide.epcbSideBottom)
     Dim u1 = AddPart("U1", smd:=True), u2 = AddPart("U2", smd:=True)
-    AddOutline(j1, EPcbFabricationType.epcbFabAssembly, True)
+    top_outline = AddOutline(j1, EPcbFabricationType.epcbFabAssembly, True)
     AddOutline(j2, EPcbFabricationType.epcbFabAssembly, True)
     Dim nets = {AddNet("VIAS", 2, u2), AddNet("TH", 1, j1, u2), AddNet("U1_TDI", 0, u1), AddNet("NONE", 1, u2)}
     form.get_reflist_to_show(doc.Components(EPcbSelectionType.epcbSelectAll, EPcbComponentType.epcbCompGeneral, _
@@ -24,7 +26,7 @@ Public Class GoTests
       Find(Of RadioButton)(form, "rb_top").Checked = True
       form.Cmd_goClick(Nothing, EventArgs.Empty)
       Assert.Equal({0, 0, 0, 1}, nets.Select(Function(n) n.RequiredNumberOfTestPoints))
-      Assert.Equal(1, LayerPoints("ARX_COMP_MASK_1").Count)
+      Assert.Equal({top_outline}, LayerPoints("ARX_COMP_MASK_1"))
       Assert.Empty(LayerPoints("ARX_COMP_MASK_2"))
     End Using
   End Sub
