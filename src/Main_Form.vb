@@ -253,6 +253,9 @@ Public Class Main_Form
     '
     '
     pb_status.Maximum = comps.Count
+    ' The loop processes clicks, so what starts a drawing or sets its side is off until it ends.
+    Me.cmd_go.Enabled = False
+    Me.grp_select_side.Enabled = False
     For Each comp In comps
       ' side 1 selects top-side parts; any other value selects the bottom side.
       If side = 1 Then
@@ -308,6 +311,8 @@ next_comp:
       ' Clicks are processed during the loop, so another handler can run before this one returns.
       Application.DoEvents()
     Next comp
+    Me.cmd_go.Enabled = True
+    Me.grp_select_side.Enabled = True
     '
     pb_status.Value = 0
     doc.CurrentUnit = unit_type

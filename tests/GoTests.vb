@@ -44,6 +44,31 @@ Public Class GoTests
   End Sub
 
   <Fact>
+  Sub SideAndGoClickedWhileKeepoutsAreDrawnChangeNoOutline()
+    Using form As New Main_Form
+      OpenBoard(form)
+      ' Shown without its start, which the licence server would end, so that its buttons take clicks.
+      RemoveHandler form.Load, AddressOf form.Main_FormLoad
+      form.Show()
+      Find(Of TextBox)(form, "txt_min_vias").Text = "2"
+      Find(Of RadioButton)(form, "rb_both").Checked = True
+      Dim go = Find(Of Button)(form, "cmd_go")
+      Dim bottom = Find(Of RadioButton)(form, "rb_bottom")
+      ' These clicks come at the top side's first drawing step, as clicks do while the loop runs.
+      ' A click reaches only a control that can take it, which Mono's RadioButton.PerformClick
+      ' doesn't check.
+      form.BeginInvoke(New MethodInvoker(Sub()
+                                           If bottom.CanSelect Then bottom.PerformClick()
+                                           go.PerformClick()
+                                         End Sub))
+      go.PerformClick()
+      Assert.Equal({top_outline}, LayerPoints("ARX_COMP_MASK_1"))
+      Assert.Equal(1, LayerPoints("ARX_COMP_MASK_2").Count)
+      Assert.True(go.Enabled And bottom.Enabled)
+    End Using
+  End Sub
+
+  <Fact>
   Sub GoWithoutMinimumViasAsksForItAndChangesNoNet()
     Using dialogs As New Dialogs, form As New Main_Form
       Dim nets = OpenBoard(form)
