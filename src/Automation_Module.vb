@@ -1,5 +1,5 @@
-Imports system.io
-Imports Microsoft.win32
+Imports System.IO
+Imports Microsoft.Win32
 Module Automation_Module
 
     Public app As MGCPCB.Application
@@ -209,7 +209,7 @@ ErrorDocumentValidate:
         Using sr As New System.IO.StreamReader(file)
             ' An empty file gives an empty list.
             While sr.Peek <> -1
-                tmp.add(sr.ReadLine)
+                tmp.Add(sr.ReadLine)
             End While
         End Using
         Return tmp

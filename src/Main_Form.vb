@@ -135,7 +135,7 @@ Public Class Main_Form
     MsgBox("there are " & objs.Count & " objects collected")
     zone_stack = ""
     For Each obj In objs
-      zone_stack = zone_stack & obj.name & vbCrLf
+      zone_stack = zone_stack & obj.Name & vbCrLf
       If obj.Name = "Placement Outline" Then MsgBox("found a placement outline")
     Next obj
     MsgBox("Collected objects:" & vbCrLf & vbCrLf & zone_stack)
