@@ -25,7 +25,7 @@ Public Class Main_Form
       If comp.IsSMD() = False Then
         ' InStr returning 1 means the part name starts with "MTG"; the test is case sensitive.
         If InStr(1, comp.Name, "MTG") = 1 Then Continue For
-        comp_name = comp.RefDes.ToString
+        comp_name = comp.RefDes
         If reflist_to_show.Contains(comp_name) = False Then reflist_to_show.Add(comp_name)
       End If
     Next comp
@@ -42,10 +42,10 @@ Public Class Main_Form
       ' find the TDI comps
       ' Go through TDI nets and look for all comps on all pins and add to list
       ' 
-      If InStr(UCase(net.Name.ToString), "TDI") > 0 Then
+      If InStr(UCase(net.Name), "TDI") > 0 Then
         pins = net.Pins(MGCPCB.EPcbSelectionType.epcbSelectAll)
         For Each pin In pins
-          comp_name = pin.Component.RefDes.ToString
+          comp_name = pin.Component.RefDes
           If all_tdi_comps.Contains(comp_name) = False Then
             System.Diagnostics.Debug.Print("adding " & comp_name & " to the TDI comp list.")
             all_tdi_comps.Add(comp_name)
@@ -58,7 +58,7 @@ Public Class Main_Form
       If InStr(UCase(net.Name), "TDO") > 0 Then
         pins = net.Pins(MGCPCB.EPcbSelectionType.epcbSelectAll)
         For Each pin In pins
-          comp_name = pin.Component.RefDes.ToString
+          comp_name = pin.Component.RefDes
           If all_tdo_comps.Contains(comp_name) = False Then
             System.Diagnostics.Debug.Print("adding " & comp_name & " to the TDO comp list.")
             all_tdo_comps.Add(comp_name)
