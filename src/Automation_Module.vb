@@ -82,7 +82,6 @@ Module Automation_Module
     Sub get_mglaunch()
         Dim reg As RegistryKey
         Dim cur_ver As String
-        Dim tmp() As String
         reg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\mglaunch.exe", False)
         If reg Is Nothing Then
             cur_ver = "Critical registry keys are missing.  This most likely means that the Mentor Graphics "
@@ -248,14 +247,11 @@ ErrorDocumentValidate:
         Dim new_pt(1) As Double
         Dim rotated_x As Double
         Dim rotated_y As Double
-        Dim pi As Double
         Dim angle As Double
 
 
-        pi = Math.PI
-
         ' Converts degrees to radians. For example, r = 30 gives about 0.5236.
-        angle = r * pi / 180
+        angle = r * Math.PI / 180
 
         rotated_x = x * Math.Cos(angle) - y * Math.Sin(angle)
 

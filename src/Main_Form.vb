@@ -11,7 +11,6 @@ Public Class Main_Form
     ' comp list to placed into checkbox list box
     '
     Dim comp As MGCPCB.Component = Nothing
-    Dim i As Int32
     Dim net As MGCPCB.Net
     Dim nets As MGCPCB.Nets
     Dim pin As MGCPCB.Pin
@@ -178,22 +177,15 @@ Public Class Main_Form
     Dim unit_type As Integer
     Dim extrem As MGCPCB.Extrema
     Dim bd_otline As MGCPCB.BoardOutline
-    Dim pins As MGCPCB.Pins
-    Dim pin As MGCPCB.Pin
-    Dim pads As MGCPCB.Pads
-    Dim pad As MGCPCB.Pad
-    Dim rct_array(3) As Double
     Dim fab As MGCPCB.FabricationLayerGfx
     Dim fabs As MGCPCB.FabricationLayerGfxs
     Dim geom As MGCPCB.Geometry
     Dim user_layer_gfx As MGCPCB.UserLayerGfx
     Dim user_layers As MGCPCB.UserLayers
-    Dim ctr As Int32
     Dim add_layer_flag As Boolean
     Dim width As Int32
     Dim pt_ctr As Int32
     Dim comp_ctr As Int32
-    Dim comp_list As New ArrayList
     '
     pb_status.Minimum = 0
     '
@@ -322,13 +314,10 @@ next_comp:
   ''' </summary>
   Sub update_from_file()
     Dim reflst As ArrayList = New ArrayList() ' holds testpoint list
-    Dim ctr As Int32
     '
     Dim net As MGCPCB.Net
-    Dim updating_reflist As ArrayList = New ArrayList() ' holds testpoint list
     '
     close_window("Test Point Assignment")
-    updating_reflist.Clear()
 
     reflst = Automation_Module.read_user_select_file("Select the file with no TP nets in it:", "")
     ' ArrayList.Remove drops only the first "" and the first " "; further blank lines stay and

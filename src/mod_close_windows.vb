@@ -30,7 +30,6 @@ lbl:
         ' padding.
         Dim sClass As String = Space(MAX_PATH)
         Dim sText As String = Space(MAX_PATH)
-        Dim SendRet As Object
         ' A nonzero return tells EnumWindows to keep going, so every top-level window is checked.
         EnumFunc = 1
 
@@ -40,7 +39,7 @@ lbl:
         sText = Left(sText, lText)
         If InStr(sText, window_name) > 0 Then
             ' SendMessage waits until the window has handled WM_CLOSE.
-            SendRet = SendMessage(hwnd, WM_CLOSE, 0, 0)
+            SendMessage(hwnd, WM_CLOSE, 0, 0)
         End If
 
     End Function

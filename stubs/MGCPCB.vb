@@ -219,13 +219,6 @@ Namespace MGCPCB
   Public Class Via
   End Class
 
-  ' Pads are declared by the Test Point Helper but not used.
-  Public Class Pads
-  End Class
-
-  Public Class Pad
-  End Class
-
   Public Class Objects
     Inherits LiveList(Of Object)
     Public Sub New(ByVal items As IEnumerable(Of Object))
