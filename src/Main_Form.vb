@@ -150,7 +150,7 @@ Public Class Main_Form
     '###############################################################################
     ' zero out arraylist in case called via menu command
     Dim path As String
-    Dim tp_parts_array As New ArrayList
+    Dim tp_parts_array As ArrayList
     path = System.Windows.Forms.Application.StartupPath & "\"
     Dim tp_part_ctr As Int32
     Dim file As String
@@ -313,7 +313,7 @@ next_comp:
   ''' Sets the required number of test points to 0 for every net named in the file the user picks.
   ''' </summary>
   Sub update_from_file()
-    Dim reflst As ArrayList = New ArrayList() ' holds testpoint list
+    Dim reflst As ArrayList ' holds the net names read from the file
     '
     Dim net As MGCPCB.Net
     '
