@@ -1,4 +1,4 @@
-' Answers the modal message boxes and file dialogs that a job opens: a Windows Forms timer on
+' Answers the modal message boxes and file dialogs that the window opens: a Windows Forms timer on
 ' the test's thread fills the open dialog's file-name box, then presses the AcceptButton of each
 ' dialog in Application.OpenForms, and keeps the message boxes' texts.
 Imports System.Reflection
